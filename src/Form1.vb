@@ -98,9 +98,11 @@ Public Class Form1
                     dx = x * ux + y * uy + z * uz
                     dy = x * vx + y * vy + z * vz
                     P2 = New Point(xo + dx * Unit, BoxH - (yo + dy * Unit))
+                    MyPen.Dispose()
                     MyPen = New Pen(Color.Green, 2) : g.DrawLine(MyPen, P1, P2)
                 End If
             End If
+            MyPen.Dispose() : g.Dispose()
         End With
     End Sub
 
@@ -122,6 +124,7 @@ Public Class Form1
                 Band = Math.Round(xm / ux, 1)
                 BaseBand(g, Band, Color.Black)
             End If
+            g.Dispose()
         End With
     End Sub
 
@@ -142,6 +145,7 @@ Public Class Form1
             Dim Y0 As Integer = BoxH - (yo + dy * Unit)
             Dim MyBrush As SolidBrush = New SolidBrush(cl)
             g.FillRectangle(MyBrush, X0, Y0, 3, 3)
+            MyBrush.Dispose()
         Next
     End Sub
 
@@ -157,6 +161,7 @@ Public Class Form1
         P2 = New Point(x1, y1)
         Dim MyPen As New Pen(cl, 5)
         g.DrawLine(MyPen, P1, P2)
+        MyPen.Dispose()
     End Sub
 
     Private Sub PictureBox1_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) _
@@ -326,10 +331,12 @@ Public Class Form1
                 Dim y3 As Integer = BoxH - (yo + dy * Unit)
                 Dim P3 As New Point(x3, y3)
                 g.DrawLine(MyPen2, P0, P3)
+                MyPen1.Dispose() : MyPen2.Dispose()
                 ' The delay comes from counting only (5000 × 10000 passes per step), so its length
                 ' depends on processor speed. No input is handled until the loop over th ends.
                 sleep()
             Next
+            fnt.Dispose() : MyBrush.Dispose() : g.Dispose()
         End With
     End Sub
     Sub sleep()

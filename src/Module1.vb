@@ -18,7 +18,7 @@ Module Module1
         Dim w1, w2, w3, w As Double
 
         ' v is world Z minus its part along c, so it stays perpendicular to a unit c. When c is
-        ' parallel to Z, w is 0 and v becomes NaN.
+        ' parallel to Z, w is 0, so v and u are set below instead.
         w1 = -cx * cz
         w2 = -cy * cz
         w3 = 1 - cz * cz
@@ -37,6 +37,11 @@ Module Module1
         ux = -A(1, 2) / (A(1, 1) * A(2, 2) - A(1, 2) * A(2, 1))
         uy = A(1, 1) / (A(1, 1) * A(2, 2) - A(1, 2) * A(2, 1))
         uz = 0
+        If cx = 0 And cy = 0 Then
+            ' Looking straight along Z: world Y is screen up and u = v × c = (cz, 0, 0).
+            vx = 0 : vy = 1 : vz = 0
+            ux = cz : uy = 0
+        End If
 
         w = Math.Sqrt(ux * ux + uy * uy + uz * uz)
         ux /= w
@@ -160,6 +165,7 @@ Module Module1
             p1 = New Point(xo + xs0, BoxH - (yo + ys0))
             g.DrawLine(bord, p0, p1)
         Next
+        bord.Dispose()
         bord = New Pen(Color.Black, 1)
 
         X0 = -1
@@ -221,6 +227,7 @@ Module Module1
         iy = (BoxH - (ys0 + yo - 5))
         g.DrawString(St, Fnt, cr, ix, iy)
 
+        bord.Dispose()
         bord = New Pen(Color.Blue, 1)
         bord.DashStyle = Drawing2D.DashStyle.Dot
         X0 = 0
@@ -237,6 +244,7 @@ Module Module1
         p1 = New Point(xo, BoxH - yo)
         g.DrawLine(bord, p0, p1)
 
+        bord.Dispose()
         bord = New Pen(Color.Black, 1)
         p0 = p1
         X0 = 0
@@ -256,6 +264,7 @@ Module Module1
         ix = xs0 + xo - 12
         iy = (BoxH - (ys0 + yo + 10))
         g.DrawString(St, Fnt, cr, ix, iy)
+        bord.Dispose() : cr.Dispose() : Fnt.Dispose()
 
     End Sub
 
