@@ -52,10 +52,10 @@ Module Module1
     ''' Projects a point as (p·u, p·v) and flips Y with BoxH, since screen Y grows downward.
     ''' </summary>
     Public Sub DrawAxis3D(ByVal g As Graphics)
-        Dim X0, Y0, Z0, X1, Y1, Z1 As Double
-        Dim xs0, ys0, xs1, ys1 As Double
+        Dim X0, Y0, Z0 As Double
+        Dim xs0, ys0 As Double
         Dim St As String
-        Dim Xw, Yw, Zw As Double
+        Dim Xw, Yw As Double
         Dim ix, iy As Integer
 
         Dim p0, p1 As Point
@@ -246,7 +246,6 @@ Module Module1
 
         bord.Dispose()
         bord = New Pen(Color.Black, 1)
-        p0 = p1
         X0 = 0
         Y0 = 0
         Z0 = 1
