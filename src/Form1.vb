@@ -203,7 +203,6 @@ Public Class Form1
         ''メービウスの帯を描く
         With PictureBox1
             Dim g As Graphics = .creategraphics
-            Dim fnt As Font = New Font("MS UI Gothic", 12, FontStyle.Bold)
             Dim MyBrush As New SolidBrush(Color.Blue)
             Dim MyPen As New Pen(Color.FromArgb(255, 200, 200, 200), 1)
             Dim Dth As Double = Math.PI / 100
@@ -270,7 +269,6 @@ Public Class Form1
         ''方向を描く
         With PictureBox1
             Dim g As Graphics = .creategraphics
-            Dim fnt As Font = New Font("MS UI Gothic", 12, FontStyle.Bold)
             Dim MyBrush As New SolidBrush(Color.Blue)
             Dim dth As Double = Math.PI / 100
             For th As Double = 0 To 4 * Math.PI Step dth
@@ -336,7 +334,7 @@ Public Class Form1
                 ' depends on processor speed. No input is handled until the loop over th ends.
                 sleep()
             Next
-            fnt.Dispose() : MyBrush.Dispose() : g.Dispose()
+            MyBrush.Dispose() : g.Dispose()
         End With
     End Sub
     Sub sleep()
